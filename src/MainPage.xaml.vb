@@ -20,10 +20,10 @@ Public Class MainPage
         no = Math.Min(no + 1, 60)
         If no = 60 Then no = 0
 
-        ' Cards 1 and 3 get no + 1, cards 2 and 4 get no; 7 gives 08 and 07.
-        Me.myNumber.TextBlock1.Text = (no + 1).ToString("00")
+        ' Cards 1 and 3 get the next count, cards 2 and 4 get no; 7 gives 08 and 07, 59 gives 00 and 59.
+        Me.myNumber.TextBlock1.Text = ((no + 1) Mod 60).ToString("00")
         Me.myNumber.TextBlock2.Text = no.ToString("00")
-        Me.myNumber.TextBlock3.Text = (no + 1).ToString("00")
+        Me.myNumber.TextBlock3.Text = ((no + 1) Mod 60).ToString("00")
         Me.myNumber.TextBlock4.Text = no.ToString("00")
 
         Me.myNumber.Storyboard1.Begin()

@@ -17,8 +17,10 @@ Public Class TimerTests
     Public Sub CountGoesRoundFrom59To0()
         Dim app As New App()
         Deployment.Current.Dispatcher.Run(TimeSpan.FromSeconds(0.2))
-        GetType(MainPage).GetField("no", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(app.RootVisual, 59)
-        Deployment.Current.Dispatcher.Run(TimeSpan.FromSeconds(1.3))
+        GetType(MainPage).GetField("no", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(app.RootVisual, 58)
+        Deployment.Current.Dispatcher.Run(TimeSpan.FromSeconds(1.0))
+        Assert.Equal("00 59 00 59", Cards(app))
+        Deployment.Current.Dispatcher.Run(TimeSpan.FromSeconds(1.0))
         Assert.Equal("01 00 01 00", Cards(app))
     End Sub
 
