@@ -17,7 +17,7 @@ Public Class MainPage
     Private Sub myTimer_Tick(ByVal sender As Object, ByVal e As EventArgs)
 
         ' After 59 this reaches 60 and wraps to 0, so no stays within 0 to 59.
-        no = Math.Min(no + 1, 60)
+        no += 1
         If no = 60 Then no = 0
 
         ' Cards 1 and 3 get the next count, cards 2 and 4 get no; 7 gives 08 and 07, 59 gives 00 and 59.
